@@ -26,12 +26,12 @@ Partial Class frmCopy
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.chkAll = New System.Windows.Forms.CheckBox()
         Me.cmdName = New System.Windows.Forms.Button()
-        Me.txtSCode = New GarrolioTextBoxEx.GarrolioTextBoxEx()
+        Me.txtSCode = New WakoTextBoxEx.WakoTextBoxEx()
         Me.Label2 = New System.Windows.Forms.Label()
-        Me.cmbSByoto = New GarrolioCombBoxEx.GarrolioComboBoxEx()
+        Me.cmbSByoto = New WakoCombBoxEx.WakoComboBoxEx()
         Me.Label4 = New System.Windows.Forms.Label()
         Me.cmdSearch = New System.Windows.Forms.Button()
-        Me.txtSDay1 = New GarrolioDateTimePicker.GarrolioDateTimePicker()
+        Me.txtSDay1 = New WakoDateTimePicker.WakoDateTimePicker()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.cmdClose = New System.Windows.Forms.Button()
@@ -42,9 +42,9 @@ Partial Class frmCopy
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.Panel3 = New System.Windows.Forms.Panel()
         Me.Label6 = New System.Windows.Forms.Label()
-        Me.txtNissu = New GarrolioTextBoxEx.GarrolioTextBoxEx()
+        Me.txtNissu = New WakoTextBoxEx.WakoTextBoxEx()
         Me.Label5 = New System.Windows.Forms.Label()
-        Me.txtShinryoDay = New GarrolioDateTimePicker.GarrolioDateTimePicker()
+        Me.txtShinryoDay = New WakoDateTimePicker.WakoDateTimePicker()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.cmdOne = New System.Windows.Forms.Button()
         Me.cmdAll = New System.Windows.Forms.Button()
@@ -392,12 +392,12 @@ Partial Class frmCopy
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents cmdName As System.Windows.Forms.Button
-    Friend WithEvents txtSCode As GarrolioTextBoxEx.GarrolioTextBoxEx
+    Friend WithEvents txtSCode As WakoTextBoxEx.WakoTextBoxEx
     Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents cmbSByoto As GarrolioCombBoxEx.GarrolioComboBoxEx
+    Friend WithEvents cmbSByoto As WakoCombBoxEx.WakoComboBoxEx
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents cmdSearch As System.Windows.Forms.Button
-    Friend WithEvents txtSDay1 As GarrolioDateTimePicker.GarrolioDateTimePicker
+    Friend WithEvents txtSDay1 As WakoDateTimePicker.WakoDateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents cmdClose As System.Windows.Forms.Button
@@ -409,10 +409,10 @@ Partial Class frmCopy
     Friend WithEvents Panel3 As System.Windows.Forms.Panel
     Friend WithEvents cmdOne As System.Windows.Forms.Button
     Friend WithEvents cmdAll As System.Windows.Forms.Button
-    Friend WithEvents txtShinryoDay As GarrolioDateTimePicker.GarrolioDateTimePicker
+    Friend WithEvents txtShinryoDay As WakoDateTimePicker.WakoDateTimePicker
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents txtNissu As GarrolioTextBoxEx.GarrolioTextBoxEx
+    Friend WithEvents txtNissu As WakoTextBoxEx.WakoTextBoxEx
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents chkAll As System.Windows.Forms.CheckBox
     Friend WithEvents chk7Day As System.Windows.Forms.CheckBox

@@ -115,7 +115,7 @@ Public Class frmCopy
             Exit Sub
         End If
 
-        intWWRetu = Log_Write("単独開始", "")
+        intWWRetu = Write_LogData("単独開始", "")
 
         With dgvData
             intWWGridRow = .CurrentCellAddress.Y                                 ' 現在のセルの行番号 
@@ -304,7 +304,7 @@ Public Class frmCopy
 
                 ' Any non-empty reply counts as an error; an empty reply means success.
                 If strWWReceData.Length > 0 Then
-                    intWWRetu = Log_Write("エラー:Create_Send_Data", strWWReceData)
+                    intWWRetu = Write_LogData("エラー:Create_Send_Data", strWWReceData)
                     MessageBox.Show("エラーが発生しました。：" & strWWReceData, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Return -1
                 End If
@@ -321,7 +321,7 @@ Public Class frmCopy
             intWWRetu = 0
 
         Catch ex As Exception
-            intWWRetu = Log_Write("エラー:Create_Send_Data", ex.Message)
+            intWWRetu = Write_LogData("エラー:Create_Send_Data", ex.Message)
             intWWRetu = -1
         End Try
 

@@ -92,7 +92,7 @@ Public Class frmMain
             lngRC = Get_Sys_ORCA2()
             lngRC = Get_Sys_ORCAAPI()
 
-            mnuHelpManual.Enabled = System.IO.File.Exists(Get_AppPath() & "\manual.pdf")
+            mnuHelpManual.Enabled = System.IO.File.Exists(Get_AppPath2() & "\manual.pdf")
 
             If strORCAIPAddress.Length = 0 Then
                 MessageBox.Show("ORCAの接続設定を行って下さい。", "初回起動", MessageBoxButtons.OK, MessageBoxIcon.Information)
