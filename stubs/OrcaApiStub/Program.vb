@@ -63,7 +63,7 @@ Module Program
             strWCode = "03" : strWMessage = "ドクター未設定"
         Else
             strWCode = "00" : strWMessage = "登録処理終了"
-            File.AppendAllText(strWFile, strWBody & vbLf, Encoding.UTF8)
+            File.AppendAllText(strWFile, strWBody & vbLf, New UTF8Encoding(False))
         End If
 
         Dim strWAnswer As String = "<?xml version=""1.0"" encoding=""UTF-8"" ?>" & vbLf & _
