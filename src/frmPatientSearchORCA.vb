@@ -5,9 +5,6 @@ Public Class frmPatientSearchORCA
     Private Sub frmPatientSearchORCA_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.Icon = frmMain.Icon
 
-        '選択されるまでは空
-        basORCA.strNowORCAkanjyaCode = ""
-
         With dgvData
             .Columns.Add("column1", "患者番号")
             .Columns.Add("column2", "氏名")
