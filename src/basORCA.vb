@@ -38,7 +38,7 @@ Module basORCA
         Return ""
     End Function
 
-    Private Function Get_IniFileName() As String
+    Public Function Get_IniFileName() As String
         Return basNetKyoutuu.Get_AppPath2() & "\" & basNetKyoutuu.Get_AppExeName2() & ".ini"
     End Function
 

@@ -9,7 +9,7 @@ Public Class frmKaniPass
         Dim ret As Integer
         Dim buf As New System.Text.StringBuilder
         buf.Capacity = 256
-        Dim iniFileName As String = basNetKyoutuu.Get_AppPath2() & "\" & basNetKyoutuu.Get_AppExeName2() & ".ini"
+        Dim iniFileName As String = basORCA.Get_IniFileName()
         Dim datWFirstDay As Date
 
         Me.Icon = frmMain.Icon
