@@ -209,7 +209,6 @@ Partial Class frmORCASetting2_2
         Me.Controls.Add(Me.cmdSave)
         Me.Controls.Add(Me.GroupBox1)
         Me.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Margin = New System.Windows.Forms.Padding(4)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
