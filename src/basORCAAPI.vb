@@ -196,11 +196,7 @@ Module basORCAAPI
         Dim buf As New System.Text.StringBuilder
         buf.Capacity = 256
         'iniファイルの場所を指定
-        Dim path As String = basNetKyoutuu.Get_AppPath2()
-        If Not (path.EndsWith("\")) Then
-            path = path & "\"
-        End If
-        Dim iniFileName As String = path & basNetKyoutuu.Get_AppExeName2() & ".ini"
+        Dim iniFileName As String = basORCA.Get_IniFileName()
 
         ret = basNetKyoutuu.GetPrivateProfileString("Option", "API_HOST", "localhost", buf, buf.Capacity, iniFileName)
         strORCA_HOST = buf.ToString
@@ -308,11 +304,7 @@ Module basORCAAPI
     Public Function Put_Sys_ORCAAPI() As Integer
         Dim ret As Integer
         'iniファイルの場所を指定
-        Dim path As String = basNetKyoutuu.Get_AppPath2()
-        If Not (path.EndsWith("\")) Then
-            path = path & "\"
-        End If
-        Dim iniFileName As String = path & basNetKyoutuu.Get_AppExeName2() & ".ini"
+        Dim iniFileName As String = basORCA.Get_IniFileName()
 
         ret = basNetKyoutuu.WritePrivateProfileString("Option", "API_HOST", strORCA_HOST, iniFileName)
         ret = basNetKyoutuu.WritePrivateProfileString("Option", "API_PORT", strORCA_PORT, iniFileName)

@@ -11,7 +11,7 @@ Public Class StartTests
 
                    Assert.Equal("ORCA 入院定期処方　一括作成 - 試用中", main.Text)
                    Assert.Equal(0, intUserComplet)
-                   Assert.Contains("FirstDay=" & Date.Today.ToString("yyyyMMdd"), File.ReadAllLines(Orca.IniFile))
+                   Assert.Contains("FirstDay=" & Date.Today.ToString("yyyyMMdd"), File.ReadAllLines(basORCA.Get_IniFileName()))
                    Assert.Equal(1, intORCAKaCount)
                    Assert.Equal(2, intORCAByotoCount)
                    Assert.Equal("西病棟", ORCA_Get_ByotoName("02"))
@@ -34,7 +34,7 @@ Public Class StartTests
                        End Sub)
 
                    Assert.Equal({"初回起動:ORCAの接続設定を行って下さい。"}, UI.Messages)
-                   Assert.Contains("IPAddress=127.0.0.1", File.ReadAllLines(Orca.IniFile))
+                   Assert.Contains("IPAddress=127.0.0.1", File.ReadAllLines(basORCA.Get_IniFileName()))
                    Assert.Equal(2, intORCAByotoCount)
                End Sub)
     End Sub
@@ -65,7 +65,7 @@ Public Class StartTests
                    Assert.Equal(-1, intUserComplet)
 
                    Orca.Write_Ini()
-                   File.AppendAllLines(Orca.IniFile, {"[KaniPass]", "FirstDay=" & Date.Today.AddDays(-15).ToString("yyyyMMdd")})
+                   File.AppendAllLines(basORCA.Get_IniFileName(), {"[KaniPass]", "FirstDay=" & Date.Today.AddDays(-15).ToString("yyyyMMdd")})
                    UI.WithModal(Of frmKaniPass)(Sub() Call New frmKaniPass().ShowDialog(),
                                                 Sub(f)
                                                     Assert.Equal("試用期間は終了しました。", f.lblFreeDay.Text)
@@ -90,7 +90,7 @@ Public Class StartTests
                                                           f.cmdSave.PerformClick()
                                                       End Sub)
 
-                   Assert.Contains("DBName=orca2", File.ReadAllLines(Orca.IniFile))
+                   Assert.Contains("DBName=orca2", File.ReadAllLines(basORCA.Get_IniFileName()))
                    Assert.Equal(7, intORCAKanjyaKeta)
                End Sub)
     End Sub
@@ -115,7 +115,7 @@ Public Class StartTests
                    Assert.Equal({"orca-server", "8001", "user1", "pass1"}, {strORCA_HOST, strORCA_PORT, strORCA_USER, strORCA_PASSWD})
                    Assert.Equal(5, intORCA_API_Interval)
 
-                   Dim before As String = File.ReadAllText(Orca.IniFile)
+                   Dim before As String = File.ReadAllText(basORCA.Get_IniFileName())
                    UI.WithModal(Of frmOptionORCA_API)(Sub() main.mnuToolORCAAPI.PerformClick(),
                                                       Sub(f)
                                                           f.txtHostName.Text = "other"
@@ -123,7 +123,7 @@ Public Class StartTests
                                                           f.cmdSave.PerformClick()
                                                           Assert.True(f.Visible)
                                                       End Sub)
-                   Assert.Equal(before, File.ReadAllText(Orca.IniFile))
+                   Assert.Equal(before, File.ReadAllText(basORCA.Get_IniFileName()))
                    Assert.Equal("orca-server", strORCA_HOST)
                End Sub)
     End Sub

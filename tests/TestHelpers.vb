@@ -101,7 +101,7 @@ Friend Module UI
 
 End Module
 
-' The test database (stubs/orca_db.sh) and the program's ini beside it.
+' The test database (stubs/orca_db.sh) and the program's ini (basORCA.Get_IniFileName).
 Friend Module Orca
 
     Public ReadOnly DbPort As String = If(Environment.GetEnvironmentVariable("ORCA_DB_PORT"), "5433")
@@ -109,15 +109,9 @@ Friend Module Orca
     Private ReadOnly tables As String() = {"tbl_ptnum", "tbl_ptinf", "tbl_ptnyuinrrk", "tbl_sryact", "tbl_sryacct_main", "tbl_tensu",
                                            "tbl_srykamst", "tbl_btumst", "tbl_jyurrk", "tbl_srycmt"}
 
-    Public ReadOnly Property IniFile As String
-        Get
-            Return Path.Combine(basNetKyoutuu.Get_AppPath2(), basNetKyoutuu.Get_AppExeName2() & ".ini")
-        End Get
-    End Property
-
     ' A fresh ini: ORCA database and API settings for this machine, no trial date yet.
     Public Sub Write_Ini(Optional ByVal dbAddress As String = "127.0.0.1", Optional ByVal dbPort As String = Nothing)
-        File.WriteAllLines(IniFile, {"[ORCA]", "IPAddress=" & dbAddress, "Port=" & If(dbPort, Orca.DbPort), "DBName=orca", "User=orca",
+        File.WriteAllLines(basORCA.Get_IniFileName(), {"[ORCA]", "IPAddress=" & dbAddress, "Port=" & If(dbPort, Orca.DbPort), "DBName=orca", "User=orca",
                                      "Password=", "KanjyaKeta=5", "[Option]", "API_HOST=127.0.0.1", "API_PORT=" & Api.Port,
                                      "API_USER=" & Api.User, "API_PASSWD=" & Api.Password, "Interval=0"})
     End Sub
