@@ -38,6 +38,7 @@ Module basAutoUpdate
                 Ret = 0
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Ret = 1
         End Try
         Auto_Update = Ret
@@ -78,6 +79,7 @@ Module basAutoUpdate
 
         Catch ex As Exception
             Check_Update = False
+            Throw
         End Try
     End Function
     Public Function Download_Update_File() As Integer

@@ -294,6 +294,7 @@ Module basORCAAPI
                 ret = "登録エラー２：予期しないエラーが発生しました。"
             End If
         Catch ex As Exception
+            If Not (resp Is Nothing) Then resp.Close()
             ret = "登録エラー：エラー発生(" + ex.Message + ")"
         End Try
         req = Nothing

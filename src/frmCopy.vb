@@ -13,7 +13,7 @@ Public Class frmCopy
 
     ''' <summary>
     ''' While this is 1, dgvData_SelectionChanged returns at once, so row moves made in code do not
-    ''' start a second detail query. cmdSearch_Click sets it back to 0 when done.
+    ''' start a second detail query. cmdSearch_Click and cmdAll_Click set it back to 0 when done.
     ''' </summary>
     Dim intWSearch As Integer = 0
 
@@ -71,9 +71,10 @@ Public Class frmCopy
             MessageBox.Show("処理が完了しました。", "一括データ作成", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
+        intWSearch = 0
         Cursor.Current = Cursors.Default
     End Sub
 
@@ -277,6 +278,7 @@ Public Class frmCopy
 
             Dim sr As New System.IO.StreamReader(Get_AppPath2() & "\SendBaseSyoho.xml", System.Text.Encoding.GetEncoding("shift_jis"))
             strWWData = sr.ReadToEnd()
+            sr.Close()
 
             ' Overwrites the shared strNowORCAkanjyaCode, which cmdName_Click also reads.
             strNowORCAkanjyaCode = dgvData.Rows(intWGridRow).Cells(0).Value
@@ -524,6 +526,7 @@ Public Class frmCopy
             End If
             strWFrom = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON " & _
                            "tbl_sryacct_main.zainum = tbl_sryact.zainum AND " & _
+                               "tbl_sryact.sryym = tbl_sryacct_main.sryym AND " & _
                                "tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND " & _
                                "tbl_sryact.ptid = tbl_sryacct_main.ptid AND " & _
                                "tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn " & _
@@ -532,6 +535,7 @@ Public Class frmCopy
                                "tbl_sryact.srycd1 = tbl_tensu.srycd"
             strWFrom1 = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON " & _
                            "tbl_sryacct_main.zainum = tbl_sryact.zainum AND " & _
+                               "tbl_sryact.sryym = tbl_sryacct_main.sryym AND " & _
                                "tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND " & _
                                "tbl_sryact.ptid = tbl_sryacct_main.ptid AND " & _
                                "tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn " & _
@@ -540,6 +544,7 @@ Public Class frmCopy
                                "tbl_sryact.srycd2 = tbl_tensu.srycd"
             strWFrom2 = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON " & _
                            "tbl_sryacct_main.zainum = tbl_sryact.zainum AND " & _
+                               "tbl_sryact.sryym = tbl_sryacct_main.sryym AND " & _
                                "tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND " & _
                                "tbl_sryact.ptid = tbl_sryacct_main.ptid AND " & _
                                "tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn " & _
@@ -548,6 +553,7 @@ Public Class frmCopy
                                "tbl_sryact.srycd3 = tbl_tensu.srycd"
             strWFrom3 = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON " & _
                            "tbl_sryacct_main.zainum = tbl_sryact.zainum AND " & _
+                               "tbl_sryact.sryym = tbl_sryacct_main.sryym AND " & _
                                "tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND " & _
                                "tbl_sryact.ptid = tbl_sryacct_main.ptid AND " & _
                                "tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn " & _
@@ -556,6 +562,7 @@ Public Class frmCopy
                                "tbl_sryact.srycd4 = tbl_tensu.srycd"
             strWFrom4 = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON " & _
                            "tbl_sryacct_main.zainum = tbl_sryact.zainum AND " & _
+                               "tbl_sryact.sryym = tbl_sryacct_main.sryym AND " & _
                                "tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND " & _
                                "tbl_sryact.ptid = tbl_sryacct_main.ptid AND " & _
                                "tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn " & _
@@ -799,12 +806,12 @@ Public Class frmCopy
 
                         .Rows(intWWJyushin_Count).Cells(3).Value = strWWName
 
-                        ' Format "#,##.00" gives 1 → "1.00", 1234.5 → "1,234.50" and 0.5 → ".50".
-                        ' This text, separator included, is what Create_RpData later puts in 数量.
+                        ' Format "0.00" gives 1 → "1.00", 1234.5 → "1234.50" and 0.5 → "0.50".
+                        ' This text is what Create_RpData later puts in 数量.
                         ' An empty or non-numeric DSuryo throws and stops the load at that row.
                         decWWSuryo = Decimal.Parse(NpgsqlDataRdr("DSuryo").ToString)
 
-                        .Rows(intWWJyushin_Count).Cells(4).Value = decWWSuryo.ToString("#,##.00")
+                        .Rows(intWWJyushin_Count).Cells(4).Value = decWWSuryo.ToString("0.00")
 
 
                         .Rows(intWWJyushin_Count).Cells(5).Value = NpgsqlDataRdr("taniname").ToString.Trim
@@ -1021,9 +1028,13 @@ Public Class frmCopy
 
         Debug.Print("push button")
 
+        If dgvData.CurrentCellAddress.Y + 1 >= dgvData.Rows.Count Then
+            Exit Sub
+        End If
+
         intWSearch = 1
         intWWRowCount = dgvData.CurrentCellAddress.Y + 1
-        dgvData.Item(0, intWWRowCount).Selected = True
+        dgvData.CurrentCell = dgvData.Item(0, intWWRowCount)
 
         intWWRetu = Sleep_Time(1)
 
@@ -1037,5 +1048,6 @@ Public Class frmCopy
         Debug.Print(intWWRowCount & ":" & strWPTID & "-" & Now())
 
         intWWRetu = Create_SQL_Data_Show()
+        intWSearch = 0
     End Sub
 End Class

@@ -111,7 +111,7 @@ Public Class frmMain
             intORCAByotoCount = ORCA_Get_Byoto_Data()
 
         Catch ex As System.Exception
-            If ex.Message.IndexOf("接続の確立に失敗") > 0 Then
+            If ex.Message.IndexOf("接続の確立に失敗") >= 0 Then
                 MessageBox.Show("ORCAに接続できません。", "ORCA接続エラー", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 NpgsqlConnOpen = False
             Else

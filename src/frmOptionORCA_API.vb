@@ -8,9 +8,11 @@ Public Class frmOptionORCA_API
     ' 保存ボタンがクリックされたとき
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
         Dim rtn As Integer
+        Dim intWInterval As Integer
 
-        ' A non-numeric interval leaves the dialog open and saves nothing, so no field is changed.
-        If IsNumeric(txtInterval.Text) = False Then
+        ' An interval that is not a whole number leaves the dialog open and saves nothing, so no
+        ' field is changed.
+        If Integer.TryParse(txtInterval.Text, intWInterval) = False Then
             Exit Sub
         End If
 
@@ -18,7 +20,7 @@ Public Class frmOptionORCA_API
         strORCA_PORT = txtPortNumber.Text
         strORCA_USER = txtUserName.Text
         strORCA_PASSWD = txtPassword.Text
-        intORCA_API_Interval = Integer.Parse(txtInterval.Text)
+        intORCA_API_Interval = intWInterval
 
         ' Shared settings are already updated before this call, and the dialog closes whatever it
         ' returns.

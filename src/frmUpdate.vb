@@ -143,6 +143,7 @@ Public Class frmUpdate
 
     Catch ex As Exception
       UpCnt = -1
+      MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Try
 
     Cursor.Current = Cursors.Default

@@ -48,12 +48,19 @@ Public Class CopyTests
     End Sub
 
     <Fact>
-    Public Sub Send_all_posts_one_body_per_listed_patient()
+    Public Sub Send_all_posts_one_body_per_listed_patient_and_a_row_chosen_afterwards_shows_its_drugs()
         UI.Run(Sub()
-                   With_Copy(Sub(f) f.cmdAll.PerformClick())
+                   With_Copy(Sub(f)
+                                 Orca.Zai(2, "202612", 202, "21", "TEIKI", 16, "620000001", 0.5)
+                                 f.cmdAll.PerformClick()
+                                 f.dgvData.CurrentCell = f.dgvData(0, 0)
+                                 Assert.Equal({"201", "202"}, Orca.Cells(f.dgvData2, 1))
+                             End Sub)
                    Assert.Equal({"一括送信確認:一括して定期処方のデータを送信しますか？", "一括データ作成:処理が完了しました。"}, UI.Messages)
                End Sub)
-        Assert.Equal({"00002", "00001"}, Api.Bodies().SelectMany(Function(b) Values(b, "Patient_ID")))
+        Dim bodies As XElement() = Api.Bodies()
+        Assert.Equal({"00002", "00001"}, bodies.SelectMany(Function(b) Values(b, "Patient_ID")))
+        Assert.Equal({"3.00", "0.50"}, Values(bodies(0), "Medication_Number"))
     End Sub
 
     <Fact>

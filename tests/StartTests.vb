@@ -96,7 +96,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ORCA_API_settings_are_saved_to_the_ini_and_a_non_numeric_interval_saves_nothing()
+    Public Sub ORCA_API_settings_are_saved_to_the_ini_and_an_interval_not_a_whole_number_saves_nothing()
         UI.Run(Sub()
                    Orca.Insert_Patients()
                    Orca.Write_Ini()
@@ -119,7 +119,7 @@ Public Class StartTests
                    UI.WithModal(Of frmOptionORCA_API)(Sub() main.mnuToolORCAAPI.PerformClick(),
                                                       Sub(f)
                                                           f.txtHostName.Text = "other"
-                                                          f.txtInterval.Text = "abc"
+                                                          f.txtInterval.Text = "1.5"
                                                           f.cmdSave.PerformClick()
                                                           Assert.True(f.Visible)
                                                       End Sub)

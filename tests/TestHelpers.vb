@@ -179,8 +179,8 @@ Friend Module Orca
     End Sub
 
     ' The rows most tests share: two wards, three drugs, and on 2026/12/16 two inpatients
-    ' (山田: 内服 101 and 頓服 103 TEIKI, 外用 102 general with a comment line; 佐藤: 内服 201 TEIKI)
-    ' and one discharged patient with a TEIKI 剤.
+    ' (山田: 内服 101 and 頓服 103 TEIKI, 外用 102 general with a comment line; 佐藤: 内服 201 TEIKI,
+    ' whose 剤 number also stands in November's accounts) and one discharged patient with a TEIKI 剤.
     Public Sub Insert_Patients()
         Clear()
         Insert("tbl_btumst", "btunum,btuname", "01", "東病棟")
@@ -198,6 +198,7 @@ Friend Module Orca
         Insert("tbl_srycmt", "hospnum,ptid,zainum,rennum,srycd,cmtnaiyo", 1D, 1D, 102D, 1D, "810000001", "就寝前に貼付")
         Zai(1, "202612", 103, "22", "TEIKI", 16, "620000003", 2)
         Zai(2, "202612", 201, "21", "TEIKI", 16, "620000002", 3)
+        Insert("tbl_sryacct_main", "hospnum,ptid,nyugaikbn,sryym,zainum,hkncombi,drcd,day_16", 1D, 2D, "1", "202611", 201D, "0002", "", 1D)
         Zai(3, "202612", 301, "21", "TEIKI", 16, "620000001", 1)
     End Sub
 
