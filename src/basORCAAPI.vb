@@ -224,7 +224,6 @@ Module basORCAAPI
         Dim idx2 As Integer = 0
         Dim rtn As Integer = 0
         Dim ret1 As Integer = 0
-        Dim ret2 As Integer = 0
 
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
         '--------------------------------------------------------------------------------------------
@@ -254,7 +253,6 @@ Module basORCAAPI
         Catch we As WebException
             If we.Status = WebExceptionStatus.ProtocolError Then
                 Dim res As System.Net.HttpWebResponse = DirectCast(we.Response, System.Net.HttpWebResponse)
-                Dim rtn1 As Integer = CType(res.StatusCode, Integer)
                 res.Close()
             Else
                 System.Console.WriteLine(we.Message)

@@ -1,9 +1,6 @@
 Module basORCA_TeikiSyoho_Copy
 
     Public Function Get_Sys() As Integer
-        Dim wRet As Integer
-        Dim sbuf As New System.Text.StringBuilder
-        sbuf.Capacity = 256
         Dim iniFullFileName As String
         iniFullFileName = System.Windows.Forms.Application.StartupPath
         ' Add the separator only when it is missing, so a path already ending in a backslash is
@@ -15,7 +12,6 @@ Module basORCA_TeikiSyoho_Copy
     End Function
 
     Public Function Put_Sys() As Integer
-        Dim wRet As Integer
         Dim iniFullFileName As String
         iniFullFileName = System.Windows.Forms.Application.StartupPath
         If iniFullFileName.EndsWith("\") = False Then iniFullFileName += "\"

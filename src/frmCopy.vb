@@ -132,11 +132,9 @@ Public Class frmCopy
 
     Private Sub cmdSearch_Click(sender As System.Object, e As System.EventArgs) Handles cmdSearch.Click
         Dim intWWRetu As Integer
-        Dim strWWSQL As String()
         Dim strWKanjyaCode As String = ""
 
         Dim strWByotouCode As String = ""
-        Dim strWKensaDay As String = ""
 
         Dim intWWCount As Integer = 0
         Dim strWWData As String()
@@ -147,14 +145,6 @@ Public Class frmCopy
         Dim strWOrderBy As String = ""
 
         Dim strWWGrup_By As String = " GROUP BY tbl_ptnum.ptnum, tbl_ptnum.ptid, tbl_ptinf.kananame, tbl_ptinf.name, tbl_ptinf.sex,tbl_ptinf.birthday, tbl_ptnyuinrrk.btunum, tbl_ptnyuinrrk.brmnum, tbl_ptnyuinrrk.nyuinymd, tbl_ptnyuinrrk.taiinymd"
-
-        Dim strWWSQL1 As String = ""
-        Dim strWWSQL2 As String = ""
-        Dim strWWSQL3 As String = ""
-        Dim strWWSQL4 As String = ""
-        Dim strWWSQL5 As String = ""
-        Dim strWWSQL6 As String = ""
-        Dim strWWSQL7 As String = ""
 
         Dim strWWJoken_SRY As String = ""
 
@@ -271,7 +261,6 @@ Public Class frmCopy
         Dim strWWShinryouDay As String = ""
         Dim strWWRpData As String = ""
         Dim strWWReceData As String = ""
-        Dim intWWTensuScore As Integer = 0
 
         Try
             Cursor.Current = Cursors.WaitCursor
@@ -347,7 +336,6 @@ Public Class frmCopy
         Dim strWWRp_Syousai_D(40) As String
         Dim strWWNaiys As String = ""
         Dim strWWRp As String = ""
-        Dim strWWRpDateilKei As String = ""
         Dim strWWBase_Rp As String = ""
         Dim strWWSrykCode As String = ""
 
@@ -359,15 +347,7 @@ Public Class frmCopy
         Dim strWWHken_Code As String = ""
         Dim strWWTosuNissu As String = ""
 
-        Dim strWWkensa_Kei As String = ""
-        Dim strWWKensa_Syousai As String = ""
-
-        Dim strWShobyouCode As String = ""                      '傷病名コード
         Dim strWBunrui As String = ""                           '分類
-        Dim strWLog_Message As String = ""
-        Dim intWork_Ret As Integer = 0
-
-        Dim strWWCount As String = ""
 
         Try
 
@@ -484,8 +464,6 @@ Public Class frmCopy
         Dim strWSQL4 As String = ""
         Dim strWSQL5 As String = ""
 
-        Dim strWGrup_By As String = ""
-
         Dim strWFrom As String = ""
         Dim strWFrom1 As String = ""
         Dim strWFrom2 As String = ""
@@ -496,7 +474,6 @@ Public Class frmCopy
 
         Dim strWJyoken As String = ""
         Dim strWJyoken_Datr As String = ""
-        Dim strWDay As String = ""
         Dim strWKai As String = ""
         Dim strWKaisu As String = ">0"
 
@@ -619,9 +596,6 @@ Public Class frmCopy
         Dim strWWByoto As String = ""
         Dim strWByotouName As String = ""
 
-        Dim intWWHaneiKensu As Integer = 0
-        Dim intWWKensaKensu As Integer = 0
-
         Try
             Cursor.Current = Cursors.WaitCursor
 
@@ -735,15 +709,11 @@ Public Class frmCopy
         Dim intWWCount As Integer = 0
         Dim intWWJyushin_Count As Integer = 0
         Dim strWWHoken_Code As String = ""
-        Dim strWWJigyou_Code As String = ""
         Dim strWkubetsu As String = ""
 
-        Dim intWWNiyouKensu As Integer = 0
-        Dim intWWTuukinKensu As Integer = 0
         Dim decWWSuryo As Decimal = 0
 
         Dim strWDrCode As String = ""
-        Dim DoubleQuote As String = """"
         Dim strWWName As String = ""
 
         Try
@@ -771,7 +741,6 @@ Public Class frmCopy
 
             If intWWCount = 1 Then
                 intWWJyushin_Count = -1
-                intWWNiyouKensu = 0
 
                 Do While NpgsqlDataRdr.Read()
 

@@ -256,8 +256,6 @@ Public Class frmEdit
         Dim strSFORM2 As String = ""
         Dim strSFORM3 As String = ""
         Dim strSFORM4 As String = ""
-        Dim strSWhere As String = ""
-        Dim strSOrder As String = ""
         Dim strSUnion As String = ""
         Dim strSKBNWhere As String = ""
         Dim strSTDAY As String = ""
@@ -310,17 +308,11 @@ Public Class frmEdit
     ''' Returns 0 when done. After an exception it returns the value last assigned to Set_Data.
     ''' </summary>
     Private Function Set_Data(strWWSQL As String) As Integer
-        Dim intResult As Integer = 0
         Dim intRecordCount As Integer '検索数の確認
-        Dim intGLine As Integer = 0
-        Dim intResults As Integer = 0
         Dim intRLine As Integer = 0
         Dim strWSEX As String = ""
         Dim strWHCODE As String = ""
         Dim strWHName As String = ""
-        Dim intGanLine As Integer = 0
-        Dim intDcount As Integer = 0
-        Dim intCount As Integer
 
         Try
             'データの読み出し
@@ -422,21 +414,13 @@ Public Class frmEdit
     ''' return value follows the same rule as Set_Data.
     ''' </summary>
     Private Function Set_Data2(strWWSQL As String) As Integer
-        Dim intResult As Integer = 0
-        Dim intRecordCount As Integer '検索数の確認
         Dim intGLine As Integer = 0 '一般行数カウント
         Dim intTLine As Integer = 0 '定期行数カウント
         Dim intRLine As Integer = 0 '全行数カウント
-        Dim intGanLine As Integer = 0
-        Dim intDcount As Integer = 0
         Dim strWZAIKBN As String = ""   '剤種　21内服　２２頓服　２３外用
         Dim strWZAIKBN2 As String = ""
-        Dim intCount As Integer = 0
-        Dim intLine As Integer = 0 '作業用（行）
-        Dim intDLine As Integer = 0 '検索処理用
         Dim douDsuryo As Decimal
         Dim strDRName As String = ""
-        Dim strDATE As String = ""
         Dim strDGRP As String = ""
         Dim strDgrp2 As String = ""
 
@@ -471,7 +455,6 @@ Public Class frmEdit
                 ' one grid.
                 intGLine = -1
                 intTLine = -1
-                Dim intCCount As Integer = 0
                 Do While basNpgsql.NpgsqlDataRdr.Read '該当件数分が処理
                     strDgrp2 = basNpgsql.NpgsqlDataRdr("srykbn").ToString.Trim
 
@@ -525,7 +508,6 @@ Public Class frmEdit
                             .Rows(intTLine).Cells(10).Value = basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim 'PTID
                             .Rows(intTLine).Cells(11).Value = basNpgsql.NpgsqlDataRdr("sryym").ToString.Trim 'SRYYM
                         End With
-                        intDcount += 1 '定期の数をカウント
                     Else
                         With dgvData2
                             intGLine += 1
@@ -545,7 +527,6 @@ Public Class frmEdit
                             .Rows(intGLine).Cells(10).Value = basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim 'PTID
                             .Rows(intGLine).Cells(11).Value = basNpgsql.NpgsqlDataRdr("sryym").ToString.Trim 'SRYYM
                         End With
-                        intCCount += 1 '一般の数をカウント
                     End If
                     Application.DoEvents()
                 Loop

@@ -26,7 +26,6 @@ Public Class frmUpdate
     Dim srySuryo3_ As String = ""
     Dim srySuryo4_ As String = ""
     Dim srySuryo5_ As String = ""
-    Dim hoken_ As String = ""
     Dim zainum_ As String = ""
     Dim bText As String = ""
     Dim bText2 As String = ""
@@ -35,7 +34,6 @@ Public Class frmUpdate
     Dim bText5 As String = ""
     Dim bText6 As String = ""
     Dim bText7 As String = ""
-    Dim UpCnt As Integer = 0
 
     Try
 
@@ -142,7 +140,6 @@ Public Class frmUpdate
       End If
 
     Catch ex As Exception
-      UpCnt = -1
       MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Try
 
