@@ -1,8 +1,5 @@
 Option Strict On
 
-Imports System.Security.Cryptography
-
-
 Module basLogWrite
 
     Public intDBSelect As Integer

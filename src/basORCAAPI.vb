@@ -3,8 +3,6 @@ Option Strict On
 Imports System.IO
 Imports System.Text
 Imports System.Net
-Imports System.Security.Cryptography
-Imports System.Runtime.InteropServices
 
 Module basORCAAPI
     Public strORCA_HOST As String

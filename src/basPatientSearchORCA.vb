@@ -1,6 +1,3 @@
-Imports Npgsql
-Imports System.Data.OleDb
-
 ''' <summary>
 ''' Module members are shared, so one set of these references serves the whole application; each
 ''' stays Nothing until assigned.

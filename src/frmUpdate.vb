@@ -1,4 +1,3 @@
-Imports System.Data.OleDb
 Imports Npgsql
 
 Public Class frmUpdate
