@@ -15,10 +15,10 @@ Public Class frmEdit
     Private Sub cmdJyogai_Click(sender As System.Object, e As System.EventArgs) Handles cmdJyogai.Click
         Dim intCount As Integer
         Dim intRLine As Integer
-        Dim strWanser As String = ""
+        Dim strWSQL As String = ""
         Dim strRptid As String = ""
         Dim strRNumber As String = ""
-        Dim strRRyaka As String = ""
+        Dim strRSryka As String = ""
         Dim strRSRYYM As String = ""
 
         Try
@@ -35,12 +35,12 @@ Public Class frmEdit
                 ' the UPDATE match the wrong rows or none.
                 strRptid = .Rows(intRLine).Cells(10).Value.ToString.Trim '対象患者のＰＴＩＤ
                 strRNumber = .Rows(intRLine).Cells(1).Value.ToString.Trim
-                strRRyaka = .Rows(intRLine).Cells(7).Value.ToString.Trim
+                strRSryka = .Rows(intRLine).Cells(7).Value.ToString.Trim
                 strRSRYYM = .Rows(intRLine).Cells(11).Value.ToString.Trim
             End With
             ' Each value has its single quotes doubled so it stays inside its SQL string literal.
-            strWanser = " UPDATE tbl_sryact SET termid='' WHERE ptid='" & strRptid.Replace("'", "''") & "' AND sryka='" & strRRyaka.Replace("'", "''") & "' AND sryym='" & strRSRYYM.Replace("'", "''") & "' AND zainum='" & strRNumber.Replace("'", "''") & "'"
-            intCount = basNpgsql.Execute_QueryNpgSQL(strWanser, 0)
+            strWSQL = " UPDATE tbl_sryact SET termid='' WHERE ptid='" & strRptid.Replace("'", "''") & "' AND sryka='" & strRSryka.Replace("'", "''") & "' AND sryym='" & strRSRYYM.Replace("'", "''") & "' AND zainum='" & strRNumber.Replace("'", "''") & "'"
+            intCount = basNpgsql.Execute_QueryNpgSQL(strWSQL, 0)
             ' The lists are reloaded only when Execute_QueryNpgSQL returns something other than
             ' -1. Otherwise the grids keep showing the previous split.
             If intCount <> -1 Then
@@ -170,10 +170,10 @@ Public Class frmEdit
     Private Sub cmdTeiki_Click(sender As System.Object, e As System.EventArgs) Handles cmdTeiki.Click
         Dim intCount As Integer
         Dim intRLine As Integer
-        Dim strWanser As String = ""
+        Dim strWSQL As String = ""
         Dim strRptid As String = ""
         Dim strRNumber As String = ""
-        Dim strRRyaka As String = ""
+        Dim strRSryka As String = ""
         Dim strRSRYYM As String = ""
 
         Try
@@ -188,13 +188,13 @@ Public Class frmEdit
                 ' Same cell layout as dgvData3, since Set_Grid2 builds an identical one.
                 strRptid = .Rows(intRLine).Cells(10).Value.ToString.Trim '対象患者のＰＴＩＤ
                 strRNumber = .Rows(intRLine).Cells(1).Value.ToString.Trim
-                strRRyaka = .Rows(intRLine).Cells(7).Value.ToString.Trim
+                strRSryka = .Rows(intRLine).Cells(7).Value.ToString.Trim
                 strRSRYYM = .Rows(intRLine).Cells(11).Value.ToString.Trim
             End With
             ' 'TEIKI' must match exactly the literal Set_Data2 compares against, after Trim.
-            strWanser = " UPDATE tbl_sryact SET termid='TEIKI' WHERE ptid='" & strRptid.Replace("'", "''") & "' AND sryka='" & strRRyaka.Replace("'", "''") & "' AND sryym='" & strRSRYYM.Replace("'", "''") & "' AND zainum='" & strRNumber.Replace("'", "''") & "'"
+            strWSQL = " UPDATE tbl_sryact SET termid='TEIKI' WHERE ptid='" & strRptid.Replace("'", "''") & "' AND sryka='" & strRSryka.Replace("'", "''") & "' AND sryym='" & strRSRYYM.Replace("'", "''") & "' AND zainum='" & strRNumber.Replace("'", "''") & "'"
 
-            intCount = basNpgsql.Execute_QueryNpgSQL(strWanser, 0)
+            intCount = basNpgsql.Execute_QueryNpgSQL(strWSQL, 0)
             If intCount <> -1 Then
                 intCount = Create_SQL_Data_Show() '定期から来る場合は表示
             End If
@@ -247,16 +247,16 @@ Public Class frmEdit
     Private Function Create_SQL_Data_Show() As Integer
         Dim intResult As Integer
         Dim strSHSQL As String = ""
-        Dim strSWSQL4 As String = ""
+        Dim strSWSQL1 As String = ""
         Dim strSWSQL2 As String = ""
         Dim strSWSQL3 As String = ""
-        Dim strSWSQL44 As String = ""
+        Dim strSWSQL4 As String = ""
         Dim strSFORM0 As String = ""
         Dim strSFORM1 As String = ""
         Dim strSFORM2 As String = ""
         Dim strSFORM3 As String = ""
         Dim strSFORM4 As String = ""
-        Dim strSUnion As String = ""
+        Dim strSWSQL5 As String = ""
         Dim strSKBNWhere As String = ""
         Dim strSTDAY As String = ""
         Dim strWWDay As String = ""
@@ -277,11 +277,11 @@ Public Class frmEdit
             ' Each tbl_sryact row holds up to five drug slots (srycd1..5, srysuryo1..5), and one
             ' SELECT per slot turns them into separate rows. DREN = rennum*10+slot keeps slot
             ' order under each rennum: rennum 3, slot 2 gives 32.
-            strSWSQL4 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+1 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo1 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
+            strSWSQL1 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+1 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo1 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
             strSWSQL2 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+2 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo2 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
             strSWSQL3 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+3 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo3 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
-            strSWSQL44 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+4 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo4 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
-            strSUnion = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+5 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo5 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
+            strSWSQL4 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+4 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo4 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
+            strSWSQL5 = "SELECT tbl_sryact.ptid, tbl_sryact.sryka, tbl_sryacct_main.hkncombi, tbl_sryacct_main.drcd, tbl_sryact.srykbn, tbl_sryact.zainum, tbl_sryact.rennum*10+5 AS DREN, tbl_tensu.srycd,tbl_tensu.name, tbl_sryact.srysuryo5 AS DSuryo, tbl_tensu.taniname,day_" & strWWDay & " AS DKaisu,tbl_sryact.termid,tbl_sryact.sryym,tbl_sryact.hospnum,tbl_sryact.rennum"
 
             'srysuryo5　末尾５を追加
             strSFORM0 = " FROM tbl_sryact INNER JOIN tbl_sryacct_main ON tbl_sryacct_main.zainum = tbl_sryact.zainum AND tbl_sryact.sryym = tbl_sryacct_main.sryym AND tbl_sryact.hospnum = tbl_sryacct_main.hospnum AND tbl_sryact.ptid = tbl_sryacct_main.ptid AND tbl_sryact.nyugaikbn = tbl_sryacct_main.nyugaikbn LEFT JOIN tbl_tensu ON tbl_sryact.srycd1 = tbl_tensu.srycd"
@@ -294,7 +294,7 @@ Public Class frmEdit
             ' fails it, and empty slots drop out despite the LEFT JOIN. UNION ALL keeps
             ' duplicates. Wrapping the union lets one ORDER BY srykbn, zainum, DREN sort all five
             ' branches.
-            strSHSQL = "SELECT * FROM ( " & strSWSQL4 & strSFORM0 & strSKBNWhere & " UNION ALL " & strSWSQL2 & strSFORM1 & strSKBNWhere & " UNION ALL " & strSWSQL3 & strSFORM2 & strSKBNWhere & " UNION ALL " & strSWSQL44 & strSFORM3 & strSKBNWhere & " UNION ALL " & strSUnion & strSFORM4 & strSKBNWhere & ") AS SELECTSET " & strSHSQL
+            strSHSQL = "SELECT * FROM ( " & strSWSQL1 & strSFORM0 & strSKBNWhere & " UNION ALL " & strSWSQL2 & strSFORM1 & strSKBNWhere & " UNION ALL " & strSWSQL3 & strSFORM2 & strSKBNWhere & " UNION ALL " & strSWSQL4 & strSFORM3 & strSKBNWhere & " UNION ALL " & strSWSQL5 & strSFORM4 & strSKBNWhere & ") AS SELECTSET " & strSHSQL
 
             intResult = Set_Data2(strSHSQL)
 
@@ -418,11 +418,10 @@ Public Class frmEdit
         Dim intTLine As Integer = 0 '定期行数カウント
         Dim intRLine As Integer = 0 '全行数カウント
         Dim strWZAIKBN As String = ""   '剤種　21内服　２２頓服　２３外用
-        Dim strWZAIKBN2 As String = ""
+        Dim strWYakuhinName As String = ""
         Dim douDsuryo As Decimal
-        Dim strDRName As String = ""
+        Dim strDRCode As String = ""
         Dim strDGRP As String = ""
-        Dim strDgrp2 As String = ""
 
         Try
             'データの読み出し
@@ -456,31 +455,31 @@ Public Class frmEdit
                 intGLine = -1
                 intTLine = -1
                 Do While basNpgsql.NpgsqlDataRdr.Read '該当件数分が処理
-                    strDgrp2 = basNpgsql.NpgsqlDataRdr("srykbn").ToString.Trim
+                    strWZAIKBN = basNpgsql.NpgsqlDataRdr("srykbn").ToString.Trim
 
                     ' The query admits only 21, 22 and 23. Any other value would keep the previous
                     ' row's label.
-                    If strDgrp2 = "21" Then
+                    If strWZAIKBN = "21" Then
                         strDGRP = "内服"
-                    ElseIf strDgrp2 = "22" Then
+                    ElseIf strWZAIKBN = "22" Then
                         strDGRP = "頓服"
-                    ElseIf strDgrp2 = "23" Then
+                    ElseIf strWZAIKBN = "23" Then
                         strDGRP = "外用"
                     End If
 
                     '医師名（利用）
-                    If strDRName.Length = 0 Then
+                    If strDRCode.Length = 0 Then
                         ' The doctor is looked up once, from the first row, and reused for every
                         ' row of this load.
-                        strDRName = basNpgsql.ORCA_GetRireki_DoctorCode2(basNpgsql.NpgsqlDataRdr("hospnum").ToString.Trim, basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim, txtSDay1.Text.Replace("/", ""), basNpgsql.NpgsqlDataRdr("sryka").ToString.Trim, "1")
+                        strDRCode = basNpgsql.ORCA_GetRireki_DoctorCode2(basNpgsql.NpgsqlDataRdr("hospnum").ToString.Trim, basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim, txtSDay1.Text.Replace("/", ""), basNpgsql.NpgsqlDataRdr("sryka").ToString.Trim, "1")
                     End If
 
-                    strWZAIKBN2 = ""
+                    strWYakuhinName = ""
                     '薬品名称
                     If basNpgsql.NpgsqlDataRdr("srycd").ToString.Trim = "810000001" Then
-                        strWZAIKBN2 = basNpgsql.ORCA_Get_Comment2(basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim, "810000001", basNpgsql.NpgsqlDataRdr("zainum").ToString.Trim, basNpgsql.NpgsqlDataRdr("rennum").ToString.Trim, basNpgsql.NpgsqlDataRdr("hospnum").ToString.Trim) '薬品名(Comment）
+                        strWYakuhinName = basNpgsql.ORCA_Get_Comment2(basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim, "810000001", basNpgsql.NpgsqlDataRdr("zainum").ToString.Trim, basNpgsql.NpgsqlDataRdr("rennum").ToString.Trim, basNpgsql.NpgsqlDataRdr("hospnum").ToString.Trim) '薬品名(Comment）
                     Else
-                        strWZAIKBN2 = basNpgsql.NpgsqlDataRdr("name").ToString.Trim '薬品名(名称）
+                        strWYakuhinName = basNpgsql.NpgsqlDataRdr("name").ToString.Trim '薬品名(名称）
                     End If
 
                     ' Compared after Trim, so a padded termid still counts as 'TEIKI'.
@@ -492,7 +491,7 @@ Public Class frmEdit
                             .Rows(intTLine).Cells(1).Value = basNpgsql.NpgsqlDataRdr("zainum").ToString.Trim '剤番号
 
                             .Rows(intTLine).Cells(2).Value = basNpgsql.NpgsqlDataRdr("srycd").ToString.Trim 'コード()
-                            .Rows(intTLine).Cells(3).Value = strWZAIKBN2 '名称
+                            .Rows(intTLine).Cells(3).Value = strWYakuhinName '名称
                             ' Decimal.Parse uses the current culture. An empty DSuryo throws, and
                             ' the Catch ends the load.
                             douDsuryo = Decimal.Parse(basNpgsql.NpgsqlDataRdr("DSuryo").ToString())
@@ -503,7 +502,7 @@ Public Class frmEdit
                             .Rows(intTLine).Cells(6).Value = basNpgsql.NpgsqlDataRdr("Dkaisu").ToString.Trim '回数
                             .Rows(intTLine).Cells(7).Value = basNpgsql.NpgsqlDataRdr("sryka").ToString.Trim 'コード()
 
-                            .Rows(intTLine).Cells(8).Value = strDRName '医師（利用）
+                            .Rows(intTLine).Cells(8).Value = strDRCode '医師（利用）
                             .Rows(intTLine).Cells(9).Value = basNpgsql.NpgsqlDataRdr("hkncombi").ToString.Trim 'コード()
                             .Rows(intTLine).Cells(10).Value = basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim 'PTID
                             .Rows(intTLine).Cells(11).Value = basNpgsql.NpgsqlDataRdr("sryym").ToString.Trim 'SRYYM
@@ -515,14 +514,14 @@ Public Class frmEdit
                             .Rows(intGLine).Cells(0).Value = strDGRP
                             .Rows(intGLine).Cells(1).Value = basNpgsql.NpgsqlDataRdr("zainum").ToString.Trim '剤番号
                             .Rows(intGLine).Cells(2).Value = basNpgsql.NpgsqlDataRdr("srycd").ToString.Trim 'コード()
-                            .Rows(intGLine).Cells(3).Value = strWZAIKBN2 '名称
+                            .Rows(intGLine).Cells(3).Value = strWYakuhinName '名称
                             douDsuryo = Decimal.Parse(basNpgsql.NpgsqlDataRdr("DSuryo").ToString())
                             .Rows(intGLine).Cells(4).Value = douDsuryo.ToString("#,##.00") '数量
                             .Rows(intGLine).Cells(5).Value = basNpgsql.NpgsqlDataRdr("taniname").ToString.Trim '単位
                             .Rows(intGLine).Cells(6).Value = basNpgsql.NpgsqlDataRdr("Dkaisu").ToString.Trim '回数
                             .Rows(intGLine).Cells(7).Value = basNpgsql.NpgsqlDataRdr("sryka").ToString.Trim 'コード()
 
-                            .Rows(intGLine).Cells(8).Value = strDRName '医師（利用）
+                            .Rows(intGLine).Cells(8).Value = strDRCode '医師（利用）
                             .Rows(intGLine).Cells(9).Value = basNpgsql.NpgsqlDataRdr("hkncombi").ToString.Trim 'コード()
                             .Rows(intGLine).Cells(10).Value = basNpgsql.NpgsqlDataRdr("ptid").ToString.Trim 'PTID
                             .Rows(intGLine).Cells(11).Value = basNpgsql.NpgsqlDataRdr("sryym").ToString.Trim 'SRYYM
