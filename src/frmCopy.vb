@@ -328,22 +328,22 @@ Public Class frmCopy
     ''' rows, an exception makes the result an empty string.
     ''' </summary>
     Private Function Create_RpData(ByVal strWWData As String) As String
-        Dim intWWWssei_count As Integer = 0
+        Dim intWWRp_count As Integer = 0
         Dim intWWCount As Integer = 0
-        Dim intWWKensa_count As Integer = 0
+        Dim intWWSyousai_count As Integer = 0
         Dim intWGCount As Integer = -1
         Dim strWWRp_Syousai(40) As String
         Dim strWWRp_Syousai_D(40) As String
-        Dim strWWNaiys As String = ""
+        Dim strWWNaiyo As String = ""
         Dim strWWRp As String = ""
         Dim strWWBase_Rp As String = ""
         Dim strWWSrykCode As String = ""
 
         ' Starting at "00" makes the first row open a group unless its 剤番号 is itself "00".
-        Dim strWWSryaK As String = "00"
+        Dim strWWZainum As String = "00"
 
-        Dim strWWShindoK As String = ""
-        Dim strWWIgaku_Code As String = ""
+        Dim strWWShinryoKa As String = ""
+        Dim strWWIshi_Code As String = ""
         Dim strWWHken_Code As String = ""
         Dim strWWTosuNissu As String = ""
 
@@ -354,19 +354,19 @@ Public Class frmCopy
             With dgvData2
                 For intWWCount = 0 To .Rows.Count - 1
 
-                    If strWWSryaK = .Rows(intWWCount).Cells(1).Value Then               '　2014/02/13 
-                        intWWKensa_count = intWWKensa_count + 1
+                    If strWWZainum = .Rows(intWWCount).Cells(1).Value Then               '　2014/02/13 
+                        intWWSyousai_count = intWWSyousai_count + 1
 
                         ' Every single quote in the detail template becomes a double quote before
                         ' placeholders are filled.
-                        strWWRp_Syousai_D(intWWKensa_count) = strORCA_API_Shinryo_Rp_Detail.Replace("'", """")
+                        strWWRp_Syousai_D(intWWSyousai_count) = strORCA_API_Shinryo_Rp_Detail.Replace("'", """")
 
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("レセ電算コード", .Rows(intWWCount).Cells(2).Value.ToString.Trim())
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("レセ電算名称", .Rows(intWWCount).Cells(3).Value.ToString.Trim())
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("数量", .Rows(intWWCount).Cells(4).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("レセ電算コード", .Rows(intWWCount).Cells(2).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("レセ電算名称", .Rows(intWWCount).Cells(3).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("数量", .Rows(intWWCount).Cells(4).Value.ToString.Trim())
 
                     Else
-                        strWWSryaK = .Rows(intWWCount).Cells(1).Value
+                        strWWZainum = .Rows(intWWCount).Cells(1).Value
 
                         ' The 剤種 label written by Set_Data2 is mapped back to 210, 220 or 230. Any
                         ' other label keeps the previous group's code and name.
@@ -383,41 +383,41 @@ Public Class frmCopy
 
                         ' A new group first closes the previous one by filling its 処方内容 with the
                         ' collected details. The very first group has nothing to close.
-                        If intWWWssei_count = 0 Then
-                            intWWWssei_count = 1
+                        If intWWRp_count = 0 Then
+                            intWWRp_count = 1
                         Else
-                            strWWNaiys = ""
+                            strWWNaiyo = ""
 
-                            For intWGCount = 1 To intWWKensa_count
-                                strWWNaiys = strWWNaiys + strWWRp_Syousai_D(intWGCount)
+                            For intWGCount = 1 To intWWSyousai_count
+                                strWWNaiyo = strWWNaiyo + strWWRp_Syousai_D(intWGCount)
                             Next
 
-                            strWWRp_Syousai(intWWWssei_count) = strWWRp_Syousai(intWWWssei_count).Replace("処方内容", strWWNaiys)
-                            intWWWssei_count = intWWWssei_count + 1
+                            strWWRp_Syousai(intWWRp_count) = strWWRp_Syousai(intWWRp_count).Replace("処方内容", strWWNaiyo)
+                            intWWRp_count = intWWRp_count + 1
                         End If
 
-                        strWWRp_Syousai(intWWWssei_count) = strORCA_API_Shinryo_Rp_Head.Replace("'", """")
-                        intWWKensa_count = 1
-                        strWWRp_Syousai_D(intWWKensa_count) = strORCA_API_Shinryo_Rp_Detail.Replace("'", """")
+                        strWWRp_Syousai(intWWRp_count) = strORCA_API_Shinryo_Rp_Head.Replace("'", """")
+                        intWWSyousai_count = 1
+                        strWWRp_Syousai_D(intWWSyousai_count) = strORCA_API_Shinryo_Rp_Detail.Replace("'", """")
 
                         ' Department, doctor, insurance and days come from the first row of each
                         ' group. Only the last group's department, doctor and insurance reach the
                         ' outer template.
-                        strWWShindoK = .Rows(intWWCount).Cells(7).Value.ToString.Trim()
-                        strWWIgaku_Code = .Rows(intWWCount).Cells(8).Value.ToString.Trim()
+                        strWWShinryoKa = .Rows(intWWCount).Cells(7).Value.ToString.Trim()
+                        strWWIshi_Code = .Rows(intWWCount).Cells(8).Value.ToString.Trim()
                         strWWHken_Code = .Rows(intWWCount).Cells(9).Value.ToString.Trim()
                         strWWTosuNissu = .Rows(intWWCount).Cells(6).Value.ToString.Trim()
 
                         ' "診療種別区分名称" has to be replaced before "診療種別区分", because the shorter
                         ' placeholder is the start of the longer one. In the other order the name
                         ' placeholder would be left as the code followed by "名称".
-                        strWWRp_Syousai(intWWWssei_count) = strWWRp_Syousai(intWWWssei_count).Replace("診療種別区分名称", strWBunrui)                      ' 2014/02/13 
-                        strWWRp_Syousai(intWWWssei_count) = strWWRp_Syousai(intWWWssei_count).Replace("診療種別区分", strWWSrykCode)                      ' 2014/02/13 
-                        strWWRp_Syousai(intWWWssei_count) = strWWRp_Syousai(intWWWssei_count).Replace("回数日数", strWWTosuNissu)                      ' 2014/02/13 
+                        strWWRp_Syousai(intWWRp_count) = strWWRp_Syousai(intWWRp_count).Replace("診療種別区分名称", strWBunrui)                      ' 2014/02/13 
+                        strWWRp_Syousai(intWWRp_count) = strWWRp_Syousai(intWWRp_count).Replace("診療種別区分", strWWSrykCode)                      ' 2014/02/13 
+                        strWWRp_Syousai(intWWRp_count) = strWWRp_Syousai(intWWRp_count).Replace("回数日数", strWWTosuNissu)                      ' 2014/02/13 
 
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("レセ電算コード", .Rows(intWWCount).Cells(2).Value.ToString.Trim())
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("レセ電算名称", .Rows(intWWCount).Cells(3).Value.ToString.Trim())
-                        strWWRp_Syousai_D(intWWKensa_count) = strWWRp_Syousai_D(intWWKensa_count).Replace("数量", .Rows(intWWCount).Cells(4).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("レセ電算コード", .Rows(intWWCount).Cells(2).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("レセ電算名称", .Rows(intWWCount).Cells(3).Value.ToString.Trim())
+                        strWWRp_Syousai_D(intWWSyousai_count) = strWWRp_Syousai_D(intWWSyousai_count).Replace("数量", .Rows(intWWCount).Cells(4).Value.ToString.Trim())
 
                     End If
 
@@ -425,22 +425,22 @@ Public Class frmCopy
 
 
                 ' Closes the last group, which the loop leaves open.
-                strWWNaiys = ""
-                For intWGCount = 1 To intWWKensa_count
-                    strWWNaiys = strWWNaiys + strWWRp_Syousai_D(intWGCount)
+                strWWNaiyo = ""
+                For intWGCount = 1 To intWWSyousai_count
+                    strWWNaiyo = strWWNaiyo + strWWRp_Syousai_D(intWGCount)
                 Next
 
-                strWWRp_Syousai(intWWWssei_count) = strWWRp_Syousai(intWWWssei_count).Replace("処方内容", strWWNaiys)
+                strWWRp_Syousai(intWWRp_count) = strWWRp_Syousai(intWWRp_count).Replace("処方内容", strWWNaiyo)
 
                 strWWBase_Rp = ""
                 strWWRp = ""
-                For intWGCount = 1 To intWWWssei_count
+                For intWGCount = 1 To intWWRp_count
                     strWWRp = strWWRp + strWWRp_Syousai(intWGCount)
                 Next
 
 
-                strWWData = strWWData.Replace("診療科コード", strWWShindoK)
-                strWWData = strWWData.Replace("医師コード", strWWIgaku_Code)
+                strWWData = strWWData.Replace("診療科コード", strWWShinryoKa)
+                strWWData = strWWData.Replace("医師コード", strWWIshi_Code)
                 strWWData = strWWData.Replace("保険組番号", strWWHken_Code)
 
                 strWWBase_Rp = strWWData.Replace("処方内容", strWWRp)
@@ -594,6 +594,7 @@ Public Class frmCopy
         Dim intWWCount As Integer = 0
         Dim intWWRowCount As Integer = 0
         Dim strWWByoto As String = ""
+        Dim strWWSex As String = ""
         Dim strWByotouName As String = ""
 
         Try
@@ -649,12 +650,12 @@ Public Class frmCopy
                         .Rows(intWWJyushin_Count).Cells(2).Value = NpgsqlDataRdr("kananame").ToString.Trim
 
                         ' Only "2" shows 女; any other value shows 男.
-                        strWWByoto = "男"
+                        strWWSex = "男"
                         If NpgsqlDataRdr("sex").ToString = "2" Then
-                            strWWByoto = "女"
+                            strWWSex = "女"
                         End If
 
-                        .Rows(intWWJyushin_Count).Cells(3).Value = strWWByoto
+                        .Rows(intWWJyushin_Count).Cells(3).Value = strWWSex
                         .Rows(intWWJyushin_Count).Cells(4).Value = Convert_ORCADate_Wareki2(NpgsqlDataRdr("birthday").ToString.Trim)
 
                         strWWByoto = NpgsqlDataRdr("btunum").ToString.Trim
@@ -708,7 +709,7 @@ Public Class frmCopy
         Dim intWWRetu As Integer = 0
         Dim intWWCount As Integer = 0
         Dim intWWJyushin_Count As Integer = 0
-        Dim strWWHoken_Code As String = ""
+        Dim strWWZaisyu As String = ""
         Dim strWkubetsu As String = ""
 
         Dim decWWSuryo As Decimal = 0
@@ -749,17 +750,17 @@ Public Class frmCopy
                     strWkubetsu = NpgsqlDataRdr("srykbn").ToString.Trim
 
                     If strWkubetsu = "21" Then
-                        strWWHoken_Code = "内服"
+                        strWWZaisyu = "内服"
                     ElseIf strWkubetsu = "22" Then
-                        strWWHoken_Code = "頓服"
+                        strWWZaisyu = "頓服"
                     ElseIf strWkubetsu = "23" Then
-                        strWWHoken_Code = "外用"
+                        strWWZaisyu = "外用"
                     End If
 
                     With dgvData2
                         intWWJyushin_Count = intWWJyushin_Count + 1
                         .Rows.Add()
-                        .Rows(intWWJyushin_Count).Cells(0).Value = strWWHoken_Code
+                        .Rows(intWWJyushin_Count).Cells(0).Value = strWWZaisyu
                         .Rows(intWWJyushin_Count).Cells(1).Value = NpgsqlDataRdr("zainum").ToString.Trim
                         .Rows(intWWJyushin_Count).Cells(2).Value = NpgsqlDataRdr("srycd").ToString.Trim
 
