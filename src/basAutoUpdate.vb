@@ -45,10 +45,9 @@ Module basAutoUpdate
     End Function
 
     Public Function Check_Update() As Boolean
-        Const StringVERl As String = "Ver-"
-        Dim op As String = ""
-        Dim result2 As String = String.Format("Ver-{0}", _
-            My.Application.Info.Version.ToString())
+        Const strWVerHead As String = "Ver-"
+        Dim strWNewVersion As String = ""
+        Dim strWNowVersion As String = strWVerHead & My.Application.Info.Version.ToString()
         Dim idx1 As Integer = 0, idx2 As Integer = 0
         Check_Update = False
 
@@ -62,17 +61,17 @@ Module basAutoUpdate
             client.Dispose()
 
             ' バージョン文字列を取得します
-            idx1 = html.IndexOf(StringVERl, 0)
+            idx1 = html.IndexOf(strWVerHead, 0)
 
             If idx1 <> 0 Then
                 idx2 = html.IndexOf(" は", idx1)
-                op = html.Substring(idx1, idx2 - idx1)
+                strWNewVersion = html.Substring(idx1, idx2 - idx1)
             End If
 
 
-            If op <> result2 Then
+            If strWNewVersion <> strWNowVersion Then
                 Check_Update = True
-                strUpdate_Version = op
+                strUpdate_Version = strWNewVersion
             Else
                 Check_Update = False
             End If
