@@ -217,7 +217,7 @@ Module basORCAAPI
         Dim ret As String = ""
         Dim rettext As String = ""
         Dim retCode As String = ""
-        Dim Data3 As String = ""
+        Dim resBody As String = ""
         Dim idx1 As Integer = 0
         Dim idx2 As Integer = 0
         Dim rtn As Integer = 0
@@ -266,12 +266,12 @@ Module basORCAAPI
                 Dim sr As New StreamReader(resStream)
 
                 ' レスポンス本文を読み込み
-                Data3 = sr.ReadToEnd()
-                idx1 = Data3.IndexOf("<Api_Result type=")
-                retCode = Data3.Substring(idx1 + 26, 2)
-                idx1 = Data3.IndexOf("<Api_Result_Message type=")
-                idx2 = Data3.IndexOf("</Api_Result_Message>")
-                rettext = Data3.Substring(idx1 + 34, idx2 - idx1 - 34)
+                resBody = sr.ReadToEnd()
+                idx1 = resBody.IndexOf("<Api_Result type=")
+                retCode = resBody.Substring(idx1 + 26, 2)
+                idx1 = resBody.IndexOf("<Api_Result_Message type=")
+                idx2 = resBody.IndexOf("</Api_Result_Message>")
+                rettext = resBody.Substring(idx1 + 34, idx2 - idx1 - 34)
 
                 ' レスポンスを解放
                 sr.Close()
