@@ -47,7 +47,6 @@ Public Class frmCopy
                 ' The reload is done explicitly below.
                 intWSearch = 1
                 dgvData.CurrentCell = dgvData.Item(0, intWKanjya)
-                intWWCount = intWKanjya
 
                 intWWRetu = Sleep_Time(1)
 
@@ -213,17 +212,15 @@ Public Class frmCopy
 
     Private Sub dgvData_SelectionChanged(sender As System.Object, e As System.EventArgs) Handles dgvData.SelectionChanged
         Dim intWWRetu As Integer = 0
-        Dim intWWSearch As Integer = 0
+        Dim intWWGridRow As Integer = 0
 
         If intWSearch = 1 Then
             Exit Sub
         End If
 
-        intWWSearch = 0
-
         With dgvData
-            intWWSearch = .CurrentCellAddress.Y
-            strWPTID = .Rows(intWWSearch).Cells(7).Value
+            intWWGridRow = .CurrentCellAddress.Y
+            strWPTID = .Rows(intWWGridRow).Cells(7).Value
         End With
 
         intWWRetu = Create_SQL_Data_Show()
@@ -483,7 +480,7 @@ Public Class frmCopy
             ' "2015/11/07" becomes "20151107". Characters 6-7 give "07", which is parsed to "7"
             ' for column day_7.
             strWJyoken_Datr = txtSDay1.Text.Replace("/", "")
-            strWKai = (Integer.Parse(strWJyoken_Datr.Substring(6, 2))).ToString
+            strWKai = Integer.Parse(strWJyoken_Datr.Substring(6, 2)).ToString
 
             If chk7Day.Checked = True Then
                 strWKaisu = "=7"
